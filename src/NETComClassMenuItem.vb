@@ -29,7 +29,7 @@ Public Class NETComClassMenuItem
     ''' with the stored style, so a stored value of 2 shows the embossed caption, and a value
     ''' outside 0 to 2 throws IndexOutOfRangeException.
     ''' </summary>
-    Public m_StyleChoice(2) As String
+    Public m_StyleChoice(TS_EMBOSSED) As String
 
     ''' <summary>
     ''' These values are both the numbers stored in the Style fields and the indices into
