@@ -43,7 +43,7 @@ Public Class NETComClassMenuItem
         ' The captions come from the resources of UCLabelProps, the same keys used for its radio
         ' buttons. The Style setters match incoming text against these strings, so what is
         ' displayed and what is parsed back stay in step in every language.
-        Dim resources As Object = New ResourceManager(GetType(UCLabelProps))
+        Dim resources As New ResourceManager(GetType(UCLabelProps))
 
         m_StyleChoice(TS_ENGRAVED) = resources.GetString("radEngraved.Text")
         m_StyleChoice(TS_NONE) = resources.GetString("radNone.Text")
@@ -790,7 +790,7 @@ Public Overridable Property ImageFilename() As String
             Dim function_name = m_menu.ObjectName & "_" & m_menuItem.LogicalName & "_OnMouseEnter"
             Dim rolloverobjects() As String
             Dim listrollover As String = ""
-            Dim g As Object
+            Dim g As String
 
             m_scriptparser.GetRollOverObjectsInFunction(m_kernel.LMScript, function_name, rolloverobjects)
             If Not rolloverobjects Is Nothing Then
