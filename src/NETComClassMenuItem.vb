@@ -275,8 +275,8 @@ Public Overridable Property ImageFilename() As String
     Public Class CPropsNormal
         Inherits CMenuProps
 
-        Public Sub New(ByVal netclassmenuitems As NETComClassMenuItem, ByVal menu As CLMMenu, ByVal menuitem As CLMMenuItem, ByVal kernel As CLMKernel)
-            MyBase.New(netclassmenuitems, menu, menuitem, kernel)
+        Public Sub New(ByVal netclassmenuitem As NETComClassMenuItem, ByVal menu As CLMMenu, ByVal menuitem As CLMMenuItem, ByVal kernel As CLMKernel)
+            MyBase.New(netclassmenuitem, menu, menuitem, kernel)
             ' Binds this object to the item's normal-look settings; CPropsOver binds to PropsOver
             ' the same way.
             m_props = m_menuitem.PropsNormal
@@ -447,8 +447,8 @@ Public Overridable Property ImageFilename() As String
     Partial Public Class CPropsOver
         Inherits CMenuProps
 
-        Public Sub New(ByVal netclassmenuitems As NETComClassMenuItem, ByVal menu As CLMMenu, ByVal menuitem As CLMMenuItem, ByVal kernel As CLMKernel)
-            MyBase.New(netclassmenuitems, menu, menuitem, kernel)
+        Public Sub New(ByVal netclassmenuitem As NETComClassMenuItem, ByVal menu As CLMMenu, ByVal menuitem As CLMMenuItem, ByVal kernel As CLMKernel)
+            MyBase.New(netclassmenuitem, menu, menuitem, kernel)
             m_props = m_menuitem.PropsOver
         End Sub
 
